@@ -29,7 +29,7 @@ Public Class Main
             'コピーする要素を指定
             MSApp.CommandState.StartLocate(Me)
         Catch ex As System.Exception
-            End
+            MessageBox.Show(ex.Message, "処理の中止", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
     End Sub
 
