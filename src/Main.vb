@@ -39,9 +39,9 @@ Public Class Main
                       ByVal View As MicroStationDGN.View) _
                       Implements MicroStationDGN.ILocateCommandEvents.Accept
         Dim l_oCloneElement As MicroStationDGN.Element
-        Dim l_lStart, l_lCount As Integer
+        Dim l_lEnd, l_lCount As Integer
 
-        Dim l_tCenter, l_tBasePts As MicroStationDGN.Point3d
+        Dim l_tCenter, l_tStep As MicroStationDGN.Point3d
 
         l_oCloneElement = CreateMovedElement(m_oStartElement, Point)
 
@@ -53,19 +53,19 @@ Public Class Main
 
         ' The step is the distance to the target divided by count + 1. Start X 0, target X 10 and
         ' count 4 give a step of 2.
-        l_tBasePts.X = (Point.X - m_tStartPoint.X) / CType(nudCount.Value + 1, Double)
-        l_tBasePts.Y = (Point.Y - m_tStartPoint.Y) / CType(nudCount.Value + 1, Double)
-        l_tBasePts.Z = (Point.Z - m_tStartPoint.Z) / CType(nudCount.Value + 1, Double)
+        l_tStep.X = (Point.X - m_tStartPoint.X) / CType(nudCount.Value + 1, Double)
+        l_tStep.Y = (Point.Y - m_tStartPoint.Y) / CType(nudCount.Value + 1, Double)
+        l_tStep.Z = (Point.Z - m_tStartPoint.Z) / CType(nudCount.Value + 1, Double)
 
         l_tCenter = m_tStartPoint
-        l_lStart = Decimal.ToInt32(nudCount.Value)
+        l_lEnd = Decimal.ToInt32(nudCount.Value)
 
         ' Copies land at 2, 4, 6 and 8, strictly between start and target. The copy at the target
         ' itself was added above. nudCount never goes below 1, so at least one copy is placed.
-        For l_lCount = 1 To l_lStart
-            l_tCenter.X = (l_tCenter.X + l_tBasePts.X)
-            l_tCenter.Y = (l_tCenter.Y + l_tBasePts.Y)
-            l_tCenter.Z = (l_tCenter.Z + l_tBasePts.Z)
+        For l_lCount = 1 To l_lEnd
+            l_tCenter.X = (l_tCenter.X + l_tStep.X)
+            l_tCenter.Y = (l_tCenter.Y + l_tStep.Y)
+            l_tCenter.Z = (l_tCenter.Z + l_tStep.Z)
             l_oCloneElement = CreateMovedElement(m_oStartElement, l_tCenter)
             l_oCloneElement.Redraw(MicroStationDGN.MsdDrawingMode.msdDrawingModeNormal)
             MSApp.ActiveModelReference.AddElement(l_oCloneElement)
