@@ -53,9 +53,9 @@ Public Class Main
 
         ' The step is the distance to the target divided by count + 1. Start X 0, target X 10 and
         ' count 4 give a step of 2.
-        l_tStep.X = (Point.X - m_tStartPoint.X) / CType(nudCount.Value + 1, Double)
-        l_tStep.Y = (Point.Y - m_tStartPoint.Y) / CType(nudCount.Value + 1, Double)
-        l_tStep.Z = (Point.Z - m_tStartPoint.Z) / CType(nudCount.Value + 1, Double)
+        l_tStep.X = (Point.X - m_tStartPoint.X) / (nudCount.Value + 1)
+        l_tStep.Y = (Point.Y - m_tStartPoint.Y) / (nudCount.Value + 1)
+        l_tStep.Z = (Point.Z - m_tStartPoint.Z) / (nudCount.Value + 1)
 
         l_tCenter = m_tStartPoint
         l_lEnd = Decimal.ToInt32(nudCount.Value)
@@ -63,9 +63,9 @@ Public Class Main
         ' Copies land at 2, 4, 6 and 8, strictly between start and target. The copy at the target
         ' itself was added above. nudCount never goes below 1, so at least one copy is placed.
         For l_lCount = 1 To l_lEnd
-            l_tCenter.X = (l_tCenter.X + l_tStep.X)
-            l_tCenter.Y = (l_tCenter.Y + l_tStep.Y)
-            l_tCenter.Z = (l_tCenter.Z + l_tStep.Z)
+            l_tCenter.X = l_tCenter.X + l_tStep.X
+            l_tCenter.Y = l_tCenter.Y + l_tStep.Y
+            l_tCenter.Z = l_tCenter.Z + l_tStep.Z
             l_oCloneElement = CreateMovedElement(m_oStartElement, l_tCenter)
             l_oCloneElement.Redraw(MicroStationDGN.MsdDrawingMode.msdDrawingModeNormal)
             MSApp.ActiveModelReference.AddElement(l_oCloneElement)
